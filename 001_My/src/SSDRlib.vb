@@ -1093,8 +1093,12 @@ Public Class SSDRlib
 
         For Each P As Process In Process.GetProcesses
 
-            ' Like matches any process name beginning with "SmartSDR".
-            If P.ProcessName Like "SmartSDR*" Then Return True
+            ' Like matches any process name beginning with "SmartSDR". A process that ends while
+            ' the list is read has no name left to read.
+            Try
+                If P.ProcessName Like "SmartSDR*" Then Return True
+            Catch ex As InvalidOperationException
+            End Try
 
         Next
 
