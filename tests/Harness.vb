@@ -1,0 +1,105 @@
+Imports System.IO
+Imports System.Threading
+
+''' <summary>
+''' Runs the program's forms on one UI thread of their own, with the stand-in radio described in a
+''' copy of stubs/FlexLib/Radios.sample.xml and the program's data folder in a fresh folder.
+''' </summary>
+Friend Module Harness
+
+    Friend ReadOnly Home As String = Path.Combine(Path.GetTempPath(), "keyer-tests-" & Process.GetCurrentProcess.Id)
+    Friend ReadOnly RadiosFile As String = Path.Combine(Home, "Radios.xml")
+    Friend ReadOnly Keyed As New StringWriter
+
+    Private UI As Control
+    Private Keyer As frmMorseKeyer6K
+
+    Sub New()
+        If Directory.Exists(Home) Then Directory.Delete(Home, True)
+        Directory.CreateDirectory(Home)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Radios.sample.xml"), RadiosFile)
+        Environment.SetEnvironmentVariable("FLEXLIB_RADIOS", RadiosFile)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Home)
+        Console.SetOut(TextWriter.Synchronized(Keyed))
+    End Sub
+
+    ''' <summary>Runs the action on the UI thread and waits for it; its exception is thrown here.</summary>
+    Friend Sub OnUI(action As Action)
+        If UI Is Nothing Then
+            Dim ready As New ManualResetEvent(False)
+            Dim t As New Thread(Sub()
+                                    UI = New Control
+                                    UI.CreateControl()
+                                    ready.Set()
+                                    Application.Run()
+                                End Sub) With {.IsBackground = True}
+            t.SetApartmentState(ApartmentState.STA)
+            t.Start()
+            ready.WaitOne()
+        End If
+        Dim failure As Exception = Nothing
+        UI.Invoke(Sub()
+                      Try
+                          action()
+                      Catch ex As Exception
+                          failure = ex
+                      End Try
+                  End Sub)
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    ''' <summary>Does the action on the first shown form of type T that matches, modal ones included.</summary>
+    Friend Sub Answer(Of T As Form)(action As Action(Of T), Optional match As Func(Of T, Boolean) = Nothing)
+        OnUI(Sub()
+                 Dim tmr As New Windows.Forms.Timer With {.Interval = 50}
+                 AddHandler tmr.Tick, Sub()
+                                          For Each f As Form In Application.OpenForms
+                                              Dim frm As T = TryCast(f, T)
+                                              If frm IsNot Nothing AndAlso frm.Visible AndAlso (match Is Nothing OrElse match(frm)) Then
+                                                  tmr.Dispose()
+                                                  action(frm)
+                                                  Return
+                                              End If
+                                          Next
+                                      End Sub
+                 tmr.Start()
+             End Sub)
+    End Sub
+
+    Friend Function WaitFor(condition As Func(Of Boolean), Optional seconds As Double = 10) As Boolean
+        Dim Until As Date = Now.AddSeconds(seconds)
+        While Not condition() AndAlso Now < Until
+            Thread.Sleep(20)
+        End While
+        Return condition()
+    End Function
+
+    ''' <summary>The characters the stand-in radio keyed since the last call.</summary>
+    Friend Function TakeKeyed() As String
+        SyncLock Keyed
+            Dim text As String = Keyed.ToString
+            Keyed.GetStringBuilder.Clear()
+            Return String.Concat(text.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.StartsWith("CWX: ")).Select(Function(l) l.Substring(5, 1)))
+        End SyncLock
+    End Function
+
+    ''' <summary>Starts the program's main window once, as the program does: Connect, then the callsign.</summary>
+    Friend Function StartKeyer() As frmMorseKeyer6K
+        If Keyer Is Nothing Then
+            Answer(Of SSDRlib)(Sub(f)
+                                   f.lstRadios.SelectedIndex = 0
+                                   f.btnConnect.PerformClick()
+                               End Sub)
+            Answer(Of dlgStartup)(Sub(d)
+                                      d.txtMyCall.Text = "W1ABC"
+                                      d.btnSave.PerformClick()
+                                  End Sub)
+            OnUI(Sub()
+                     Keyer = New frmMorseKeyer6K
+                     Keyer.Show()
+                 End Sub)
+        End If
+        Return Keyer
+    End Function
+
+End Module
