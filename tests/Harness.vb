@@ -17,10 +17,26 @@ Friend Module Harness
     Sub New()
         If Directory.Exists(Home) Then Directory.Delete(Home, True)
         Directory.CreateDirectory(Home)
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Radios.sample.xml"), RadiosFile)
+        WriteRadios("")
         Environment.SetEnvironmentVariable("FLEXLIB_RADIOS", RadiosFile)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Home)
         Console.SetOut(TextWriter.Synchronized(Keyed))
+    End Sub
+
+    ''' <summary>
+    ''' Writes the radios file: the sample radio, a FLEX-6400 with an old version and two slices,
+    ''' a radio whose versions name no SmartSDR, and what is given.
+    ''' </summary>
+    Friend Sub WriteRadios(more As String)
+        Dim Radios As XDocument = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Radios.sample.xml"))
+        Radios.Root.Add(XElement.Parse(
+            "<Radio Serial='TEST-2' Model='FLEX-6400' Callsign='N1TST' Nickname='Test' Versions='FPGA=1.0#SmartSDR=1.10.16'
+                    PATemp='40' Volts='54.8' SWR='1.5 2.5'>
+               <Slice Index='0' Freq='3.55' Transmit='true' Active='true' MinBandwidth='0.001' MaxBandwidth='3.5' SMeter='-80' />
+               <Slice Index='1' Freq='10.0' MinBandwidth='0.001' MaxBandwidth='7.0' />
+             </Radio>"), XElement.Parse("<Radio Serial='TEST-3' Model='FLEX-6300' Versions='FPGA=1.0' />"))
+        If more <> "" Then Radios.Root.Add(XElement.Parse(more))
+        Radios.Save(RadiosFile)
     End Sub
 
     ''' <summary>Runs the action on the UI thread and waits for it; its exception is thrown here.</summary>
@@ -28,6 +44,7 @@ Friend Module Harness
         If UI Is Nothing Then
             Dim ready As New ManualResetEvent(False)
             Dim t As New Thread(Sub()
+                                    AddHandler Application.ThreadException, Sub(s, e) Console.WriteLine("UI thread: " & e.Exception.ToString)
                                     UI = New Control
                                     UI.CreateControl()
                                     ready.Set()

@@ -111,6 +111,7 @@ Public Class SSDRlib
             Dim NrItems As Int32
 
             NrItems = CurrentRadio.SliceList.Count
+            ListOfSlicesChanged = False
 
             Dim lclList As String() = Nothing
 
@@ -662,12 +663,6 @@ Public Class SSDRlib
 
         End If
 
-        AddHandler CurrentRadio.SliceAdded, AddressOf RADIO_SliceAdded
-        AddHandler CurrentRadio.SliceRemoved, AddressOf RADIO_SliceRemoved
-        AddHandler CurrentRadio.MemoryAdded, AddressOf RADIO_MemoryAdded
-        AddHandler CurrentRadio.MemoryRemoved, AddressOf RADIO_MemoryRemoved
-
-
         ' 100 ms polling starts only after a successful connect.
         tmrSSDR.Interval = 100
 
@@ -765,6 +760,7 @@ Public Class SSDRlib
 
     Public Sub RADIO_SliceAdded(slc As Slice) Handles CurrentRadio.SliceAdded
 
+        ListOfSlicesChanged = True
 
         RaiseEvent SliceAdded(slc)
 
@@ -773,6 +769,7 @@ Public Class SSDRlib
 
     Public Sub RADIO_SliceRemoved(slc As Slice) Handles CurrentRadio.SliceRemoved
 
+        ListOfSlicesChanged = True
 
         RaiseEvent SliceRemoved(slc)
 

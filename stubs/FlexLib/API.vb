@@ -15,6 +15,7 @@ Public Class API
 
     Private Shared Discovery As Timer
     Private Shared LastChange As Date = Date.MaxValue
+    Private Shared ReadOnly Known As New Dictionary(Of String, Radio)
 
     Public Shared Sub Init()
         If Discovery Is Nothing Then Discovery = New Timer(AddressOf Discover, Nothing, 0, 100)
@@ -43,7 +44,9 @@ Public Class API
         For Each x As XElement In found
             Dim r As Radio = RadioList.Find(Function(y) y.Serial = x.@Serial)
             If r Is Nothing Then
-                r = New Radio With {.Serial = x.@Serial}
+                ' A radio that comes back on the network is known again by its serial number.
+                If Not Known.TryGetValue(x.@Serial, r) Then r = New Radio With {.Serial = x.@Serial}
+                Known(r.Serial) = r
                 r.Describe(x)
                 RadioList.Add(r)
                 RaiseEvent RadioAdded(r)

@@ -95,12 +95,15 @@ Public Class Radio
         End Get
     End Property
 
-    ''' <summary>Takes the radio's description from the file; Nothing when the radio is gone.</summary>
+    ''' <summary>
+    ''' Takes the radio's description from the file: Nothing when the radio is gone, and
+    ''' Available="false" while it is listed but takes no connection.
+    ''' </summary>
     Friend Sub Describe(x As XElement)
         Description = x
-        If x Is Nothing Then
+        If x Is Nothing OrElse x.@Available = "false" Then
             If Connected Then Disconnect()
-            Return
+            If x Is Nothing Then Return
         End If
         Model = x.@Model
         Callsign = x.@Callsign
@@ -118,7 +121,7 @@ Public Class Radio
 
     Public Function Connect(Optional reason As Object = Nothing) As Boolean
         If Connected Then Return True
-        If Description Is Nothing Then Return False
+        If Description Is Nothing OrElse Description.@Available = "false" Then Return False
         Connected = True
         ReadSlices()
         Meters = New Timer(AddressOf ReadMeters, Nothing, 50, 50)
