@@ -107,10 +107,12 @@ Friend Module Harness
                                    f.lstRadios.SelectedIndex = 0
                                    f.btnConnect.PerformClick()
                                End Sub)
-            Answer(Of dlgStartup)(Sub(d)
-                                      d.txtMyCall.Text = "W1ABC"
-                                      d.btnSave.PerformClick()
-                                  End Sub)
+            If String.IsNullOrEmpty(SetupFileName) Then
+                Answer(Of dlgStartup)(Sub(d)
+                                          d.txtMyCall.Text = "W1ABC"
+                                          d.btnSave.PerformClick()
+                                      End Sub)
+            End If
             OnUI(Sub()
                      Keyer = New frmMorseKeyer6K
                      Keyer.Show()

@@ -6,6 +6,8 @@ Public Class ToolStripNumericUpDown
 
     Public Sub New()
         MyBase.New(New NumericUpDown)
+        AutoSize = False
+        Width = 50
         AddHandler NumericUpDown.ValueChanged, Sub(sender, e) RaiseEvent ValueChanged(Me, e)
     End Sub
 

@@ -466,7 +466,7 @@ Public Class frmMorseKeyer6K
     Private Sub tscomboProfile_SelectedIndexChanged(sender As Object, e As EventArgs)
         If Not IsNothing(ProfileList) Then
             For i As Integer = 0 To ProfileList.Length - 1
-                ' Selecting a profile also applies its stored speed.
+                ' Selecting a profile also applies its stored speed, when it has one (-1 marks none).
                 If tscomboProfile.Text = ProfileList(i) Then
                     ActiveProfile = ProfileList(i)
                     Dim MsgText As String = ""
@@ -475,7 +475,7 @@ Public Class frmMorseKeyer6K
                         CurrentProfile.Initialize()
                     End If
                     DisplayProfile(CurrentProfile)
-                    SetCWspeed(CurrentProfile.Speed)
+                    If CurrentProfile.Speed >= 5 Then SetCWspeed(CurrentProfile.Speed)
                     Exit For
                 End If
             Next
@@ -538,6 +538,7 @@ Public Class frmMorseKeyer6K
                 dlgOptions.ShowDialog()
                 dlgOptions.Dispose()
                 If IsValidPortName(InputPort) Then
+                    If Not OpenCOMport(comInput, InputPort, InputPortInfo, MsgText) Then MsgBox("Error opening input serial port!" & vbCrLf & vbCrLf & MsgText, MsgBoxStyle.Critical, "SERIAL PORT ERROR!")
                 End If
                 DisplayProfile(CurrentProfile)
                 rtbBuffer.Focus()
@@ -953,6 +954,8 @@ Public Class frmMorseKeyer6K
         tstxtRadio.Name = "tstxtRadio"
         tstxtRadio.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText
         tstxtRadio.Alignment = ToolStripItemAlignment.Left
+        ' Without this, Mono sizes the empty box to its text and it cannot be seen.
+        tstxtRadio.AutoSize = False
         tstxtRadio.Size = New Size(144, 22)
         tstxtRadio.TextBoxTextAlign = HorizontalAlignment.Center
         tstxtRadio.ReadOnly = True
