@@ -6,8 +6,6 @@ Public Class ToolStripNumericUpDown
 
     Public Sub New()
         MyBase.New(New NumericUpDown)
-        AutoSize = False
-        Width = 50
         AddHandler NumericUpDown.ValueChanged, Sub(sender, e) RaiseEvent ValueChanged(Me, e)
     End Sub
 

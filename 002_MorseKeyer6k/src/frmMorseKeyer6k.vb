@@ -954,8 +954,6 @@ Public Class frmMorseKeyer6K
         tstxtRadio.Name = "tstxtRadio"
         tstxtRadio.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText
         tstxtRadio.Alignment = ToolStripItemAlignment.Left
-        ' Without this, Mono sizes the empty box to its text and it cannot be seen.
-        tstxtRadio.AutoSize = False
         tstxtRadio.Size = New Size(144, 22)
         tstxtRadio.TextBoxTextAlign = HorizontalAlignment.Center
         tstxtRadio.ReadOnly = True
