@@ -5,7 +5,7 @@ Public Class ToolStripNumericUpDown
     Public Event ValueChanged As EventHandler
 
     Public Sub New()
-        MyBase.New(New NumericUpDown)
+        MyBase.New(New NumericUpDown With {.MinimumSize = New Size(45, 0)})
         AddHandler NumericUpDown.ValueChanged, Sub(sender, e) RaiseEvent ValueChanged(Me, e)
     End Sub
 

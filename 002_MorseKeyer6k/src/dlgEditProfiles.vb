@@ -29,6 +29,7 @@ Public Class dlgEditProfiles
                 If MsgBox("Are you certain that you want to delete the profile named """ & cboSelectProfile.Text & """?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "CONFIRM PROFILE DELETE") = MsgBoxResult.Yes Then
                     If Not DeleteProfile(cboSelectProfile.Text, errString) Then _
                         Throw New ApplicationException("Error deleting profile named '" & txtProfileName.Text & "'")
+                    If Not LoadProfiles(strProfilesFile, dsProfiles, ProfileList, errString) Then Throw New ApplicationException(errString)
                     LoadProfileList()
                 End If
             End If
@@ -49,9 +50,9 @@ Public Class dlgEditProfiles
         Call DisplayCurrentProfile()
     End Sub
     Private Sub btnExitProfileEditor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExitProfileEditor.Click
-        ' Hide does not raise FormClosing, so the window position and setup data are saved only
-        ' when the form is really closed.
-        Me.Hide()
+        ' Close, not Hide: FormClosing then saves the window position and setup data, and (under
+        ' Mono) a hidden modal dialog leaves the main window disabled.
+        Me.Close()
     End Sub
     Private Sub btnMessage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMessage12.Click, btnMessage11.Click, btnMessage10.Click, btnMessage09.Click, btnMessage08.Click, btnMessage07.Click, btnMessage06.Click, btnMessage05.Click, btnMessage04.Click, btnMessage03.Click, btnMessage02.Click, btnMessage01.Click
         ' The message index comes from the button's name, so "btnMessage07" gives "07", then 7,

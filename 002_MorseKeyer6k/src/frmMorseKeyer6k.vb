@@ -531,7 +531,12 @@ Public Class frmMorseKeyer6K
                 rtbBuffer.Focus()
 
             Case "tsbtnHelp"
-                Process.Start(MyDataPath & MyName & ".pdf")
+                ' Mono cannot open a document by its name; outside Windows the desktop's viewer opens it.
+                If Environment.OSVersion.Platform = PlatformID.Unix Then
+                    Process.Start("xdg-open", """" & MyDataPath & MyName & ".pdf""")
+                Else
+                    Process.Start(MyDataPath & MyName & ".pdf")
+                End If
                 rtbBuffer.Focus()
 
             Case "tsbtnOptions"
@@ -955,6 +960,8 @@ Public Class frmMorseKeyer6K
         tstxtRadio.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText
         tstxtRadio.Alignment = ToolStripItemAlignment.Left
         tstxtRadio.Size = New Size(144, 22)
+        ' Mono sizes a tool strip text box by its text; the minimum keeps the width above.
+        tstxtRadio.TextBox.MinimumSize = New Size(144, 0)
         tstxtRadio.TextBoxTextAlign = HorizontalAlignment.Center
         tstxtRadio.ReadOnly = True
         tstxtRadio.Text = ""
