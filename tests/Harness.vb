@@ -44,7 +44,7 @@ Friend Module Harness
         If UI Is Nothing Then
             Dim ready As New ManualResetEvent(False)
             Dim t As New Thread(Sub()
-                                    AddHandler Application.ThreadException, Sub(s, e) Console.WriteLine("UI thread: " & e.Exception.ToString)
+                                    AddHandler Application.ThreadException, Sub(s, e) Console.Error.WriteLine("UI thread: " & e.Exception.ToString)
                                     UI = New Control
                                     UI.CreateControl()
                                     ready.Set()
@@ -83,6 +83,22 @@ Friend Module Harness
              End Sub)
     End Sub
 
+    ''' <summary>Starts the action on the UI thread without waiting for it, for one that opens a modal dialog.</summary>
+    Friend Sub Later(action As Action)
+        OnUI(Sub() UI.BeginInvoke(action))
+    End Sub
+
+    ''' <summary>Waits for a shown form of type T that matches, and returns it.</summary>
+    Friend Function Shown(Of T As Form)(Optional match As Func(Of T, Boolean) = Nothing) As T
+        Dim found As T = Nothing
+        WaitFor(Function()
+                    OnUI(Sub() found = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (match Is Nothing OrElse match(f))))
+                    Return found IsNot Nothing
+                End Function)
+        Assert.NotNull(found)
+        Return found
+    End Function
+
     Friend Function WaitFor(condition As Func(Of Boolean), Optional seconds As Double = 10) As Boolean
         Dim Until As Date = Now.AddSeconds(seconds)
         While Not condition() AndAlso Now < Until
@@ -100,9 +116,26 @@ Friend Module Harness
         End SyncLock
     End Function
 
-    ''' <summary>Starts the program's main window once, as the program does: Connect, then the callsign.</summary>
-    Friend Function StartKeyer() As frmMorseKeyer6K
-        If Keyer Is Nothing Then
+    ''' <summary>What the stand-in radio keys from now until the expected text has come, or ten seconds.</summary>
+    Friend Function KeyedUntil(expected As String) As String
+        Dim text As String = ""
+        WaitFor(Function()
+                    text &= TakeKeyed()
+                    Return text.Contains(expected)
+                End Function)
+        Return text
+    End Function
+
+    ''' <summary>Waits until the stand-in radio has keyed nothing for half a second, and drops what it keyed.</summary>
+    Friend Sub Quiet()
+        Do
+            Thread.Sleep(500)
+        Loop Until TakeKeyed() = ""
+    End Sub
+
+    ''' <summary>Starts the program's main window once (or again), as the program does: Connect, then the callsign.</summary>
+    Friend Function StartKeyer(Optional again As Boolean = False) As frmMorseKeyer6K
+        If Keyer Is Nothing OrElse again Then
             Answer(Of SSDRlib)(Sub(f)
                                    f.lstRadios.SelectedIndex = 0
                                    f.btnConnect.PerformClick()
@@ -116,6 +149,10 @@ Friend Module Harness
             OnUI(Sub()
                      Keyer = New frmMorseKeyer6K
                      Keyer.Show()
+                     ' The first start of a version also shows the About box as a reminder.
+                     For Each Reminder As AboutDonate In Application.OpenForms.OfType(Of AboutDonate).ToList
+                         Reminder.Close()
+                     Next
                  End Sub)
         End If
         Return Keyer

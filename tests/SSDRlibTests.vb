@@ -3,12 +3,21 @@ Imports System.IO
 ''' <summary>SSDRlib's jobs, run against the stand-in radios that Harness writes.</summary>
 <Collection("Program")>
 Public Class SSDRlibTests
+    Implements IDisposable
 
-    Private Shared Function Open(serial As String, Optional autoConnect As Boolean = False, Optional timeOut As Integer = 5) As SSDRlib
+    Private ReadOnly Links As New List(Of SSDRlib)
+
+    Private Function Open(serial As String, Optional autoConnect As Boolean = False, Optional timeOut As Integer = 5) As SSDRlib
         Dim Link As SSDRlib = Nothing
         OnUI(Sub() Link = New SSDRlib("Test", "1.0", New Bitmap(200, 100), serial, autoConnect, False, timeOut))
+        Links.Add(Link)
         Return Link
     End Function
+
+    ''' <summary>Closes the test's connections, so that their watch no longer runs on the UI thread.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        OnUI(Sub() Links.ForEach(Sub(l) l.Dispose()))
+    End Sub
 
     Private Shared Function Index(serial As String) As Integer
         Return API.RadioList.FindIndex(Function(r) r.Serial = serial)
