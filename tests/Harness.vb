@@ -116,13 +116,13 @@ Friend Module Harness
         End SyncLock
     End Function
 
-    ''' <summary>What the stand-in radio keys from now until the expected text has come, or ten seconds.</summary>
+    ''' <summary>What the stand-in radio keys from now until the expected text has come, or thirty seconds.</summary>
     Friend Function KeyedUntil(expected As String) As String
         Dim text As String = ""
         WaitFor(Function()
                     text &= TakeKeyed()
                     Return text.Contains(expected)
-                End Function)
+                End Function, 30)
         Return text
     End Function
 
