@@ -110,10 +110,12 @@ Public Class KeyerTests
         Dim k As frmMorseKeyer6K = Ready()
         OnUI(Sub() Press(k, Keys.F1))
         Assert.Equal("W1ABC", KeyedUntil("W1ABC"))
-        ' Clicking the button of the message being sent would stop it instead.
-        Assert.True(WaitFor(Function() Field(Of Short)(k, "CurrentMessage") = -1))
+        ' The same key or button while its message is being sent would stop it instead.
+        Dim Sent As Func(Of Boolean) = Function() Field(Of Short)(k, "CurrentMessage") = -1
+        Assert.True(WaitFor(Sent))
         OnUI(Sub() ClickMessage(k, k.btnMessage01, MouseButtons.Left))
         Assert.Equal("W1ABC", KeyedUntil("W1ABC"))
+        Assert.True(WaitFor(Sent))
 
         OnUI(Sub() ActiveProfile = "")
         Later(Sub() Press(k, Keys.F1))
