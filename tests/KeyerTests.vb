@@ -410,14 +410,18 @@ Public Class KeyerTests
     Public Sub ClosingSavesTheWindowPositionAndTheNextStartRestoresIt()
         Dim k As frmMorseKeyer6K = Ready()
         OnUI(Sub()
+                 InputPort = "COM9"
                  k.Location = New Point(37, 29)
                  ExitInProgress = True
                  k.Close()
              End Sub)
         ExitInProgress = False
         Assert.Equal("{X=37,Y=29}", Saved("MainWindowPosition"))
+        ' The input port is gone by the next start: Yes resets the choice.
+        Answer(Of Form)(Sub(f) f.AcceptButton.PerformClick(), Function(f) f.Text = "SERIAL PORT ERROR!")
         Dim Again As frmMorseKeyer6K = StartKeyer(True)
         OnUI(Sub() Assert.Equal(New Point(37, 29), Again.Location))
+        Assert.Equal("", Saved("InputPort"))
         Ready()
     End Sub
 

@@ -177,7 +177,7 @@ Public Class frmMorseKeyer6K
 
                     '   Serial port could not be opened
                     '   Reset serial port selection?
-
+                    modMorseKeyer6K.InputPort = ""
                 End If
             End If
 
