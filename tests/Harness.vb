@@ -65,19 +65,21 @@ Friend Module Harness
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
+    ''' <summary>The first shown form of type T that matches, or Nothing; call it on the UI thread.</summary>
+    Private Function Find(Of T As Form)(match As Func(Of T, Boolean)) As T
+        Return Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (match Is Nothing OrElse match(f)))
+    End Function
+
     ''' <summary>Does the action on the first shown form of type T that matches, modal ones included.</summary>
     Friend Sub Answer(Of T As Form)(action As Action(Of T), Optional match As Func(Of T, Boolean) = Nothing)
         OnUI(Sub()
                  Dim tmr As New Windows.Forms.Timer With {.Interval = 50}
                  AddHandler tmr.Tick, Sub()
-                                          For Each f As Form In Application.OpenForms
-                                              Dim frm As T = TryCast(f, T)
-                                              If frm IsNot Nothing AndAlso frm.Visible AndAlso (match Is Nothing OrElse match(frm)) Then
-                                                  tmr.Dispose()
-                                                  action(frm)
-                                                  Return
-                                              End If
-                                          Next
+                                          Dim frm As T = Find(match)
+                                          If frm IsNot Nothing Then
+                                              tmr.Dispose()
+                                              action(frm)
+                                          End If
                                       End Sub
                  tmr.Start()
              End Sub)
@@ -92,7 +94,7 @@ Friend Module Harness
     Friend Function Shown(Of T As Form)(Optional match As Func(Of T, Boolean) = Nothing) As T
         Dim found As T = Nothing
         WaitFor(Function()
-                    OnUI(Sub() found = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (match Is Nothing OrElse match(f))))
+                    OnUI(Sub() found = Find(match))
                     Return found IsNot Nothing
                 End Function)
         Assert.NotNull(found)
