@@ -34,9 +34,11 @@ Friend Module Harness
                     PATemp='40' Volts='54.8' SWR='1.5 2.5'>
                <Slice Index='0' Freq='3.55' Transmit='true' Active='true' MinBandwidth='0.001' MaxBandwidth='3.5' SMeter='-80' />
                <Slice Index='1' Freq='10.0' MinBandwidth='0.001' MaxBandwidth='7.0' />
-             </Radio>"), XElement.Parse("<Radio Serial='TEST-3' Model='FLEX-6300' Versions='FPGA=1.0' />"))
+             </Radio>"), XElement.Parse("<Radio Serial='TEST-3' Model='FLEX-6300' Versions='FPGA=1.0' Volts='54.8' />"))
         If more <> "" Then Radios.Root.Add(XElement.Parse(more))
         Radios.Save(RadiosFile)
+        ' Once discovery runs, the next test finds the radios as written.
+        WaitFor(Function() API.RadioList.Count = 0 OrElse API.RadioList.Count = Radios.Root.Elements.Count)
     End Sub
 
     ''' <summary>Runs the action on the UI thread and waits for it; its exception is thrown here.</summary>

@@ -14,9 +14,16 @@ Public Class SSDRlibTests
         Return Link
     End Function
 
-    ''' <summary>Closes the test's connections, so that their watch no longer runs on the UI thread.</summary>
+    ''' <summary>
+    ''' Closes the test's connections and stops their watch, which disposing leaves running, so that
+    ''' it no longer runs on the UI thread.
+    ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        OnUI(Sub() Links.ForEach(Sub(l) l.Dispose()))
+        Dim Watch As Reflection.FieldInfo = GetType(SSDRlib).GetField("_tmrSSDR", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        OnUI(Sub() Links.ForEach(Sub(l)
+                                     CType(Watch.GetValue(l), Timer).Enabled = False
+                                     l.Dispose()
+                                 End Sub))
     End Sub
 
     Private Shared Function Index(serial As String) As Integer
@@ -59,12 +66,44 @@ Public Class SSDRlibTests
         Assert.Equal("RADIO:  TEST-4", Msg)
 
         Dim Radio As Radio = Link.CurrentRadio
-        WriteRadios("<Radio Serial='TEST-4' Model='FLEX-6700' Available='false' />")
-        Assert.True(WaitFor(Function() Not Radio.Connected))
-        OnUI(Sub() Assert.False(Link.CheckRadioConnection(Msg)))
+        ' On the UI thread, so that the watch's next tick comes only after the check.
+        OnUI(Sub()
+                 WriteRadios("")
+                 Assert.True(WaitFor(Function() Not Radio.Connected AndAlso Index("TEST-4") = -1))
+                 Assert.False(Link.CheckRadioConnection(Msg))
+             End Sub)
         Assert.Equal("Radio Not connected!", Msg)
         Assert.True(WaitFor(Function() Fatal <> ""))
         Assert.Equal("Connection To radio lost!", Fatal)
+        Assert.Same(Radio, Link.CurrentRadio)
+    End Sub
+
+    <Fact>
+    Public Sub InfoAndWatchFollowTheConnectedRadioWhenAnEarlierOneLeaves()
+        StartKeyer()
+        Dim Change = Sub(edit As Action(Of XDocument))
+                         Dim Radios As XDocument = XDocument.Load(RadiosFile)
+                         edit(Radios)
+                         Radios.Save(RadiosFile)
+                     End Sub
+        Change(Sub(d) d.Root.Add(<Radio Serial="TEST-4" Model="FLEX-6700"/>, <Radio Serial="TEST-5" Model="FLEX-6500" Callsign="K5TST"/>))
+        Assert.True(WaitFor(Function() Index("TEST-5") >= 0))
+        Dim Link As SSDRlib = Open("TEST-5")
+        Dim Radio As Radio = Link.CurrentRadio
+        Change(Sub(d) d.Root.Elements.First(Function(r) r.@Serial = "TEST-4").Remove())
+        Assert.True(WaitFor(Function() Index("TEST-4") = -1))
+        Assert.Equal("FLEX-6500", Link.CurrentRadioModel)
+        Assert.Equal("FLEX-6500 - K5TST -   (s/n TEST-5)", Link.CurrentRadioInfo)
+
+        ' On the UI thread, so that the watch's next tick comes only after the check.
+        OnUI(Sub()
+                 Change(Sub(d) d.Root.Elements.First(Function(r) r.@Serial = "TEST-5").@Available = "false")
+                 Assert.True(WaitFor(Function() Not Radio.Connected))
+                 Assert.False(Link.CheckRadioConnection())
+             End Sub)
+        Change(Sub(d) d.Root.Elements.First(Function(r) r.@Serial = "TEST-5").@Available = Nothing)
+        Assert.True(WaitFor(Function() Link.CurrentRadio IsNot Nothing AndAlso Link.CurrentRadio.Connected))
+        Assert.Same(Radio, Link.CurrentRadio)
         WriteRadios("")
     End Sub
 
@@ -228,6 +267,9 @@ Public Class SSDRlibTests
         Dim Current As SSDRlib = Open("", True)
         Assert.True(WaitFor(Function() Current.Volts <> 0))
         Assert.Equal(13.8F, Current.Volts, 3)
+        Dim NoVersion As SSDRlib = Open("TEST-3")
+        Assert.True(WaitFor(Function() NoVersion.Volts <> 0))
+        Assert.Equal(13.7F, NoVersion.Volts, 3)
     End Sub
 
     <Fact>

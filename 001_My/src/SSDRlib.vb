@@ -61,15 +61,17 @@ Public Class SSDRlib
     Public Property BindingRequired As Boolean = False
     Public Property CharacterSent As Boolean = False
     ''' <summary>
-    ''' -1 until SelectRadio succeeds; after that it is an index into API.RadioList, which the tick
-    ''' uses to recover CurrentRadio after a disconnect.
+    ''' -1 until SelectRadio succeeds; after that it is the radio's index in API.RadioList at the
+    ''' time it was selected. The list shifts as radios come and go, so the radio itself is kept in
+    ''' ConnectedRadio, which the tick uses to recover CurrentRadio after a disconnect.
     ''' </summary>
     Public Property ConnectedRadioIndex As Int32 = -1
+    Private ConnectedRadio As Radio = Nothing
 
     Public ReadOnly Property CurrentRadioInfo As String
         Get
             If (ConnectedRadioIndex = -1) Then Return ""
-            Return API.RadioList(ConnectedRadioIndex).Model & " - " & API.RadioList(ConnectedRadioIndex).Callsign & " - " & API.RadioList(ConnectedRadioIndex).Nickname & "  (s/n " & API.RadioList(ConnectedRadioIndex).Serial & ")"
+            Return ConnectedRadio.Model & " - " & ConnectedRadio.Callsign & " - " & ConnectedRadio.Nickname & "  (s/n " & ConnectedRadio.Serial & ")"
 
         End Get
     End Property
@@ -77,7 +79,7 @@ Public Class SSDRlib
     Public ReadOnly Property CurrentRadioModel As String
         Get
             If (ConnectedRadioIndex = -1) Then Return ""
-            Return API.RadioList(ConnectedRadioIndex).Model
+            Return ConnectedRadio.Model
         End Get
     End Property
 
@@ -799,9 +801,9 @@ Public Class SSDRlib
         Dim ErrMsg As String = ""
 
         ' Readings from versions before 1.11.1 are divided by four, so 54.8 becomes 13.7. If no
-        ' version can be read, CurrentVersion returns Nothing, which Version's comparison ranks
-        ' below any version, so the division is applied then too.
-        If (CurrentVersion(ErrMsg) < New Version("1.11.1")) Then
+        ' version can be read, CurrentVersion returns Nothing, which counts as version 0.0, so the
+        ' division is applied then too.
+        If (If(CurrentVersion(ErrMsg), New Version()) < New Version("1.11.1")) Then
 
             Volts = lclVolts / 4
 
@@ -1032,7 +1034,7 @@ Public Class SSDRlib
 
                 CurrentRadio = Nothing         '171116
                 ' Clearing CurrentRadio sends the next tick down the recovery path that uses
-                ' ConnectedRadioIndex.
+                ' ConnectedRadio.
                 strMsg = "Radio Not connected!"   '171116
                 Return False
 
@@ -1423,10 +1425,11 @@ Public Class SSDRlib
 
         Try
 
-            ' ConnectedRadioIndex and CurrentCWX are set before any connection; ConnectToRadio
-            ' connects afterwards. A bad index throws here and comes back as ErrMsg.
+            ' ConnectedRadioIndex, ConnectedRadio and CurrentCWX are set before any connection;
+            ' ConnectToRadio connects afterwards. A bad index throws here and comes back as ErrMsg.
             CurrentRadio = API.RadioList(Index)
             ConnectedRadioIndex = Index
+            ConnectedRadio = CurrentRadio
             CurrentCWX = CurrentRadio.GetCWX
 
             Return True
@@ -1831,9 +1834,9 @@ Public Class SSDRlib
                     'must have already connect to radio - use the radio object from the original connect
                     ' We still need the connected radio index incase of a cancel 
                 Else
-                    ' Recovers the radio object from the remembered index after
-                    ' CheckRadioConnection cleared CurrentRadio on a disconnect.
-                    CurrentRadio = API.RadioList(ConnectedRadioIndex)
+                    ' Recovers the radio object that was connected after CheckRadioConnection
+                    ' cleared CurrentRadio on a disconnect.
+                    CurrentRadio = ConnectedRadio
                 End If
 
             End If

@@ -97,35 +97,42 @@ Public Class Radio
 
     ''' <summary>
     ''' Takes the radio's description from the file: Nothing when the radio is gone, and
-    ''' Available="false" while it is listed but takes no connection.
+    ''' Available="false" while it is listed but takes no connection. Describe (discovery's
+    ''' thread) and Connect (the caller's) run one at a time.
     ''' </summary>
     Friend Sub Describe(x As XElement)
-        Description = x
-        If x Is Nothing OrElse x.@Available = "false" Then
-            If Connected Then Disconnect()
-            If x Is Nothing Then Return
-        End If
-        Model = x.@Model
-        Callsign = x.@Callsign
-        Nickname = x.@Nickname
-        Versions = x.@Versions
-        SWR = New Readings(x.@SWR)
-        PATemp = New Readings(x.@PATemp)
-        Volts = New Readings(x.@Volts)
-        GuiClients.Clear()
-        For Each c As XElement In x.Elements("GuiClient")
-            GuiClients.Add(New GUIClient With {.ClientID = c.@ClientID, .Program = c.@Program})
-        Next
-        If Connected Then ReadSlices()
+        SyncLock SliceList
+            Description = x
+            If x Is Nothing OrElse x.@Available = "false" Then
+                If Connected Then Disconnect()
+                If x Is Nothing Then Return
+            End If
+            Model = x.@Model
+            Callsign = x.@Callsign
+            Nickname = x.@Nickname
+            Versions = x.@Versions
+            SWR = New Readings(x.@SWR)
+            PATemp = New Readings(x.@PATemp)
+            Volts = New Readings(x.@Volts)
+            GuiClients.Clear()
+            For Each c As XElement In x.Elements("GuiClient")
+                GuiClients.Add(New GUIClient With {.ClientID = c.@ClientID, .Program = c.@Program})
+            Next
+            If Connected Then ReadSlices()
+        End SyncLock
     End Sub
 
     Public Function Connect(Optional reason As Object = Nothing) As Boolean
         If Connected Then Return True
+        ' Checked before the lock too, so that a caller retrying in a loop leaves discovery room.
         If Description Is Nothing OrElse Description.@Available = "false" Then Return False
-        Connected = True
-        ReadSlices()
-        Meters = New Timer(AddressOf ReadMeters, Nothing, 50, 50)
-        Return True
+        SyncLock SliceList
+            If Description Is Nothing OrElse Description.@Available = "false" Then Return False
+            Connected = True
+            ReadSlices()
+            Meters = New Timer(AddressOf ReadMeters, Nothing, 50, 50)
+            Return True
+        End SyncLock
     End Function
 
     Private Sub Disconnect()
