@@ -357,11 +357,41 @@ Public Class KeyerTests
                  SSDR.CurrentRadio.Connected = False
                  Fire(k, "tmrMain_Tick", Nothing, EventArgs.Empty)
                  Assert.Equal(Color.LightPink, Box.BackColor)
-                 Fire(k, "tstxtRadio_Click", Box, EventArgs.Empty)
+                 ' A click on the box raises Click on the text box it hosts.
+                 GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box.TextBox, {EventArgs.Empty})
                  Assert.True(SSDR.CurrentRadio.Connected)
                  Fire(k, "tmrMain_Tick", Nothing, EventArgs.Empty)
                  Assert.Equal(Color.LightGreen, Box.BackColor)
              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateCheckTellsOfANewerVersionAtTheSettingsAddressAndReportsAFailure()
+        StartKeyer()
+        Dim Address As String = Path.Combine(Home, "version.txt")
+        Global.MorseKeyer6k.My.MySettings.Default("UpdateAddress") = New Uri(Address).AbsoluteUri
+        Try
+            Dim Msg As String = "", Result As Boolean
+            File.WriteAllText(Address, "7.1")
+            Later(Sub() Result = CheckForNewVersion(Msg))
+            Dim Box As Form = Shown(Of Form)(Function(f) f.Text = "NEW VERSION")
+            OnUI(Sub() Box.AcceptButton.PerformClick())
+            Assert.True(WaitFor(Function() Result))
+            Assert.Equal("Version 7.1 of MorseKeyer6k is out; this is version 6.0.", Msg)
+
+            Msg = ""
+            File.WriteAllText(Address, "6.0")
+            OnUI(Sub() Result = CheckForNewVersion(Msg))
+            Assert.True(Result)
+            Assert.Equal("", Msg)
+
+            File.Delete(Address)
+            OnUI(Sub() Result = CheckForNewVersion(Msg))
+            Assert.False(Result)
+            Assert.StartsWith("Error checking for a new version at '" & New Uri(Address).AbsoluteUri & "' -- ", Msg)
+        Finally
+            Global.MorseKeyer6k.My.MySettings.Default("UpdateAddress") = ""
+        End Try
     End Sub
 
     <Fact>

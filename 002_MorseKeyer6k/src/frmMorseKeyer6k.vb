@@ -966,7 +966,8 @@ Public Class frmMorseKeyer6K
         tstxtRadio.ReadOnly = True
         tstxtRadio.Text = ""
         tstxtRadio.ToolTipText = "Radio connection status."
-        AddHandler tstxtRadio.Click, AddressOf Me.tstxtRadio_Click
+        ' The click comes from the text box the item hosts: Mono raises no Click on the item itself.
+        AddHandler tstxtRadio.TextBox.Click, AddressOf Me.tstxtRadio_Click
         Dim tsSep1 As New ToolStripSeparator
 
         tscomboProfile = New ToolStripComboBox()

@@ -20,15 +20,12 @@ Namespace My
         ''' <summary>
         ''' Address of a text file that holds the newest version number; empty checks nothing.
         ''' </summary>
-        <Global.System.Configuration.UserScopedSettingAttribute(),
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
          Global.System.Configuration.DefaultSettingValueAttribute("")>
-        Public Property UpdateAddress() As String
+        Public ReadOnly Property UpdateAddress() As String
             Get
                 Return CType(Me("UpdateAddress"), String)
             End Get
-            Set(value As String)
-                Me("UpdateAddress") = value
-            End Set
         End Property
     End Class
 End Namespace
