@@ -10,6 +10,8 @@ Friend Module Harness
     Friend ReadOnly Home As String = Path.Combine(Path.GetTempPath(), "keyer-tests-" & Process.GetCurrentProcess.Id)
     Friend ReadOnly RadiosFile As String = Path.Combine(Home, "Radios.xml")
     Friend ReadOnly Keyed As New StringWriter
+    ''' <summary>Standard output, locked by each write and by TakeKeyed.</summary>
+    Private ReadOnly KeyedOut As TextWriter = TextWriter.Synchronized(Keyed)
 
     Private UI As Control
     Private Keyer As frmMorseKeyer6K
@@ -20,7 +22,7 @@ Friend Module Harness
         WriteRadios("")
         Environment.SetEnvironmentVariable("FLEXLIB_RADIOS", RadiosFile)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Home)
-        Console.SetOut(TextWriter.Synchronized(Keyed))
+        Console.SetOut(KeyedOut)
     End Sub
 
     ''' <summary>
@@ -41,7 +43,11 @@ Friend Module Harness
         WaitFor(Function() API.RadioList.Count = 0 OrElse API.RadioList.Count = Radios.Root.Elements.Count)
     End Sub
 
-    ''' <summary>Runs the action on the UI thread and waits for it; its exception is thrown here.</summary>
+    ''' <summary>
+    ''' Runs the action on the UI thread and waits for it, a minute at most; its exception is thrown
+    ''' here. An exception that leaves the message loop (Mono's timers let it through) is written to
+    ''' standard error, and the loop goes on.
+    ''' </summary>
     Friend Sub OnUI(action As Action)
         If UI Is Nothing Then
             Dim ready As New ManualResetEvent(False)
@@ -50,20 +56,29 @@ Friend Module Harness
                                     UI = New Control
                                     UI.CreateControl()
                                     ready.Set()
-                                    Application.Run()
+                                    Do
+                                        Try
+                                            Application.Run()
+                                        Catch ex As Exception
+                                            Console.Error.WriteLine("UI thread: " & ex.ToString)
+                                        End Try
+                                    Loop
                                 End Sub) With {.IsBackground = True}
             t.SetApartmentState(ApartmentState.STA)
             t.Start()
             ready.WaitOne()
         End If
         Dim failure As Exception = Nothing
-        UI.Invoke(Sub()
-                      Try
-                          action()
-                      Catch ex As Exception
-                          failure = ex
-                      End Try
-                  End Sub)
+        Dim done As IAsyncResult = UI.BeginInvoke(Sub()
+                                                      Try
+                                                          action()
+                                                      Catch ex As Exception
+                                                          failure = ex
+                                                      End Try
+                                                  End Sub)
+        If Not done.AsyncWaitHandle.WaitOne(TimeSpan.FromMinutes(1)) Then
+            Throw New TimeoutException("The UI thread did not finish the action within a minute; shown: " & String.Join(", ", Application.OpenForms.OfType(Of Form).Where(Function(f) f.Visible).Select(Function(f) f.Text)))
+        End If
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
@@ -72,7 +87,10 @@ Friend Module Harness
         Return Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (match Is Nothing OrElse match(f)))
     End Function
 
-    ''' <summary>Does the action on the first shown form of type T that matches, modal ones included.</summary>
+    ''' <summary>
+    ''' Does the action on the first shown form of type T that matches, modal ones included. When the
+    ''' action fails, the form is closed, so that no modal dialog is left waiting.
+    ''' </summary>
     Friend Sub Answer(Of T As Form)(action As Action(Of T), Optional match As Func(Of T, Boolean) = Nothing)
         OnUI(Sub()
                  Dim tmr As New Windows.Forms.Timer With {.Interval = 50}
@@ -80,7 +98,12 @@ Friend Module Harness
                                           Dim frm As T = Find(match)
                                           If frm IsNot Nothing Then
                                               tmr.Dispose()
-                                              action(frm)
+                                              Try
+                                                  action(frm)
+                                              Catch
+                                                  frm.Close()
+                                                  Throw
+                                              End Try
                                           End If
                                       End Sub
                  tmr.Start()
@@ -113,7 +136,7 @@ Friend Module Harness
 
     ''' <summary>The characters the stand-in radio keyed since the last call.</summary>
     Friend Function TakeKeyed() As String
-        SyncLock Keyed
+        SyncLock KeyedOut
             Dim text As String = Keyed.ToString
             Keyed.GetStringBuilder.Clear()
             Return String.Concat(text.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.StartsWith("CWX: ")).Select(Function(l) l.Substring(5, 1)))
@@ -130,11 +153,12 @@ Friend Module Harness
         Return text
     End Function
 
-    ''' <summary>Waits until the stand-in radio has keyed nothing for half a second, and drops what it keyed.</summary>
+    ''' <summary>Waits until the stand-in radio has keyed nothing for half a second (thirty seconds at most), and drops what it keyed.</summary>
     Friend Sub Quiet()
-        Do
-            Thread.Sleep(500)
-        Loop Until TakeKeyed() = ""
+        WaitFor(Function()
+                    Thread.Sleep(500)
+                    Return TakeKeyed() = ""
+                End Function, 30)
     End Sub
 
     ''' <summary>Starts the program's main window once (or again), as the program does: Connect, then the callsign.</summary>

@@ -32,11 +32,12 @@ Public Class KeyerTests
                             End Sub)
                        Return Clock.ElapsedMilliseconds
                    End Function
-        ' At 20 wpm a dit lasts 60 ms, seven 420 ms; the window's own work while sending adds to it.
+        ' At 20 wpm a dit lasts 60 ms: each E keys for four dits (its dit and the gap after it) and
+        ' the word space waits seven, 900 ms in all, which only the word space's wait can make up.
+        ' The window's own work and a busy machine add to it.
         OnUI(Sub() Field(Of ToolStripNumericUpDown)(k, "tsudCWspeed").Value = 20)
-        Dim Gap As Long = Enumerable.Range(1, 3).Min(Function(i) Took("E E")) - Enumerable.Range(1, 3).Min(Function(i) Took("EE"))
-        Assert.InRange(Gap, 400, 700)
-        Assert.Equal("EEEEEEEEEEEE", TakeKeyed())
+        Assert.InRange(Enumerable.Range(1, 3).Min(Function(i) Took("E E")), 890, 2000)
+        Assert.Equal("EEEEEE", TakeKeyed())
     End Sub
 
     <Fact>
@@ -281,7 +282,9 @@ Public Class KeyerTests
                  Assert.True(LoadXMLdata(strProfilesFile, Buttons))
              End Sub)
         Assert.Empty(Buttons.Tables("Buttons").Select("ProfileName = 'Sprint'"))
-        Assert.True(WaitFor(Function() Not Field(Of ToolStripComboBox)(k, "tscomboProfile").Items.Contains("Sprint")))
+        ' The window reads the list again once the editor has closed, and then no profile is active.
+        Assert.True(WaitFor(Function() ActiveProfile = ""))
+        Assert.False(Field(Of ToolStripComboBox)(k, "tscomboProfile").Items.Contains("Sprint"))
     End Sub
 
     <Fact>

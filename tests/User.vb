@@ -58,6 +58,8 @@ Friend Module User
                  MyCall = "W1ABC"
                  k.txtCall.Text = ""
                  k.txtName.Text = ""
+                 ' Chosen anew, so that the window takes it even where a test left the same item shown.
+                 Field(Of ToolStripComboBox)(k, "tscomboProfile").SelectedIndex = -1
                  Field(Of ToolStripComboBox)(k, "tscomboProfile").SelectedItem = "Default"
                  Field(Of ToolStripNumericUpDown)(k, "tsudCWspeed").Value = 60
              End Sub)
