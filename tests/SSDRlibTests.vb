@@ -30,6 +30,13 @@ Public Class SSDRlibTests
         Return API.RadioList.FindIndex(Function(r) r.Serial = serial)
     End Function
 
+    ''' <summary>Changes the radios file as the edit says.</summary>
+    Private Shared Sub ChangeRadios(edit As Action(Of XDocument))
+        Dim Radios As XDocument = XDocument.Load(RadiosFile)
+        edit(Radios)
+        Radios.Save(RadiosFile)
+    End Sub
+
     <Fact>
     Public Sub ConnectDialogChoosesFromTheListBySerialOrAutomatically()
         StartKeyer()
@@ -81,27 +88,22 @@ Public Class SSDRlibTests
     <Fact>
     Public Sub InfoAndWatchFollowTheConnectedRadioWhenAnEarlierOneLeaves()
         StartKeyer()
-        Dim Change = Sub(edit As Action(Of XDocument))
-                         Dim Radios As XDocument = XDocument.Load(RadiosFile)
-                         edit(Radios)
-                         Radios.Save(RadiosFile)
-                     End Sub
-        Change(Sub(d) d.Root.Add(<Radio Serial="TEST-4" Model="FLEX-6700"/>, <Radio Serial="TEST-5" Model="FLEX-6500" Callsign="K5TST"/>))
+        ChangeRadios(Sub(d) d.Root.Add(<Radio Serial="TEST-4" Model="FLEX-6700"/>, <Radio Serial="TEST-5" Model="FLEX-6500" Callsign="K5TST"/>))
         Assert.True(WaitFor(Function() Index("TEST-5") >= 0))
         Dim Link As SSDRlib = Open("TEST-5")
         Dim Radio As Radio = Link.CurrentRadio
-        Change(Sub(d) d.Root.Elements.First(Function(r) r.@Serial = "TEST-4").Remove())
+        ChangeRadios(Sub(d) d.Root.Elements.First(Function(r) r.@Serial = "TEST-4").Remove())
         Assert.True(WaitFor(Function() Index("TEST-4") = -1))
         Assert.Equal("FLEX-6500", Link.CurrentRadioModel)
         Assert.Equal("FLEX-6500 - K5TST -   (s/n TEST-5)", Link.CurrentRadioInfo)
 
         ' On the UI thread, so that the watch's next tick comes only after the check.
         OnUI(Sub()
-                 Change(Sub(d) d.Root.Elements.First(Function(r) r.@Serial = "TEST-5").@Available = "false")
+                 ChangeRadios(Sub(d) d.Root.Elements.First(Function(r) r.@Serial = "TEST-5").@Available = "false")
                  Assert.True(WaitFor(Function() Not Radio.Connected))
                  Assert.False(Link.CheckRadioConnection())
              End Sub)
-        Change(Sub(d) d.Root.Elements.First(Function(r) r.@Serial = "TEST-5").@Available = Nothing)
+        ChangeRadios(Sub(d) d.Root.Elements.First(Function(r) r.@Serial = "TEST-5").@Available = Nothing)
         Assert.True(WaitFor(Function() Link.CurrentRadio IsNot Nothing AndAlso Link.CurrentRadio.Connected))
         Assert.Same(Radio, Link.CurrentRadio)
         WriteRadios("")
@@ -183,9 +185,7 @@ Public Class SSDRlibTests
         Assert.Equal("GEN", Link.SliceBand("Q"c))
 
         WriteRadios("")
-        Dim Radios As XDocument = XDocument.Load(RadiosFile)
-        Radios.Root.Elements.First(Function(r) r.@Serial = "TEST-2").Add(<Slice Index="2" Freq="50.1"/>)
-        Radios.Save(RadiosFile)
+        ChangeRadios(Sub(d) d.Root.Elements.First(Function(r) r.@Serial = "TEST-2").Add(<Slice Index="2" Freq="50.1"/>))
         Assert.True(WaitFor(Function() Link.ListOfSlicesChanged))
         Assert.Equal(3, Link.ListOfSlices.Length)
         Assert.False(Link.ListOfSlicesChanged)
