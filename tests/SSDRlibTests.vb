@@ -7,9 +7,9 @@ Public Class SSDRlibTests
 
     Private ReadOnly Links As New List(Of SSDRlib)
 
-    Private Function Open(serial As String, Optional autoConnect As Boolean = False, Optional timeOut As Integer = 5) As SSDRlib
+    Private Function Open(serial As String, Optional autoConnect As Boolean = False, Optional timeOut As Integer = 5, Optional bind As Boolean = False) As SSDRlib
         Dim Link As SSDRlib = Nothing
-        OnUI(Sub() Link = New SSDRlib("Test", "1.0", New Bitmap(200, 100), serial, autoConnect, False, timeOut))
+        OnUI(Sub() Link = New SSDRlib("Test", "1.0", New Bitmap(200, 100), serial, autoConnect, bind, timeOut))
         Links.Add(Link)
         Return Link
     End Function
@@ -19,12 +19,16 @@ Public Class SSDRlibTests
     ''' it no longer runs on the UI thread.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dim Watch As Reflection.FieldInfo = GetType(SSDRlib).GetField("_tmrSSDR", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         OnUI(Sub() Links.ForEach(Sub(l)
-                                     CType(Watch.GetValue(l), Timer).Enabled = False
+                                     Watch(l).Enabled = False
                                      l.Dispose()
                                  End Sub))
     End Sub
+
+    ''' <summary>The connection's watch, the timer that checks the radio every 100 ms.</summary>
+    Private Shared Function Watch(link As SSDRlib) As Timer
+        Return CType(GetType(SSDRlib).GetField("_tmrSSDR", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(link), Timer)
+    End Function
 
     Private Shared Function Index(serial As String) As Integer
         Return API.RadioList.FindIndex(Function(r) r.Serial = serial)
@@ -58,6 +62,36 @@ Public Class SSDRlibTests
         Dim cancelled As SSDRlib = Open("")
         Assert.False(cancelled.RadioConnected)
         Assert.Equal(-1, cancelled.ConnectedRadioIndex)
+    End Sub
+
+    <Fact>
+    Public Sub NoRadiosDialogRetriesThenCloses()
+        StartKeyer()
+        ' The program's own connection would spend its time-out reconnecting while no radio is there.
+        OnUI(Sub() Watch(SSDR).Enabled = False)
+        Try
+            ChangeRadios(Sub(d) d.Root.RemoveNodes())
+            Assert.True(WaitFor(Function() API.RadioList.Count = 0))
+            Dim Link As SSDRlib = Nothing, Dialog As SSDRlib = Nothing, Hidden As Boolean
+            Later(Sub() Link = New SSDRlib("Test", "1.0", New Bitmap(200, 100), "", True, False, 1))
+            Dim NoRadios As Func(Of SSDRlib, Boolean) = Function(f) f.pnlNoRadios.Visible
+            Answer(Of SSDRlib)(Sub(f)
+                                   Dialog = f
+                                   CType(f.Controls.Find("btnRetry", True)(0), Button).PerformClick()
+                               End Sub, NoRadios)
+            Assert.True(WaitFor(Function()
+                                    OnUI(Sub() Hidden = Dialog IsNot Nothing AndAlso Not Dialog.Visible)
+                                    Return Hidden
+                                End Function))
+            Answer(Of SSDRlib)(Sub(f) f.btnClose.PerformClick(), NoRadios)
+            Assert.True(WaitFor(Function() Link IsNot Nothing))
+            Links.Add(Link)
+            Assert.False(Link.RadioConnected)
+        Finally
+            WriteRadios("")
+            OnUI(Sub() Watch(SSDR).Enabled = True)
+            Assert.True(WaitFor(Function() SSDR.CurrentRadio IsNot Nothing AndAlso SSDR.CurrentRadio.Connected))
+        End Try
     End Sub
 
     <Fact>
@@ -289,6 +323,8 @@ Public Class SSDRlibTests
         Assert.Null(Open("TEST-3").CurrentVersion(Msg))
         Assert.Equal("ERROR:  No version data found.", Msg)
         Assert.False(Open("TEST-3").CanBindToClient)
+        ' Where binding is required, a radio that gives no version ends the connection: no watch starts.
+        Assert.False(Watch(Open("TEST-3", bind:=True)).Enabled)
     End Sub
 
     <Fact>

@@ -497,6 +497,7 @@ Public Class SSDRlib
 
         Do
             Dim TimeOutTime As Date
+            Loop1 = False
 
             '--------------------------------
             'WAIT for a while to find a radio
@@ -643,6 +644,8 @@ Public Class SSDRlib
                 RaiseEvent FatalError(Me, e)
 
                 Me.Close()
+
+                Exit Sub
 
             End If
 
@@ -936,6 +939,8 @@ Public Class SSDRlib
 
 
             End While
+
+            If (ModMEMOBj.Index = -1) Then Throw New ApplicationException("TIMEOUT ERROR:  AddMemory function timed out!")
 
             'then assign memory object 
             mem = CurrentRadio.FindMemoryByIndex(ModMEMOBj.Index)
