@@ -173,6 +173,14 @@ Public Class KeyerTests
         Later(Sub() Press(k, Keys.F2 Or Keys.Control))
         Dim Editor As dlgEditMessage = Shown(Of dlgEditMessage)()
         OnUI(Sub()
+                 ' A left-drag that starts on a label moves the window as far as the pointer goes;
+                 ' once the form has the mouse, the moves come to it in its own coordinates.
+                 Dim Start As Point = Editor.Location
+                 Dim Grab As Point = Editor.lblMessage.Location + New Size(10, 5)
+                 Raise(Editor.lblMessage, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 5, 0))
+                 Raise(Editor, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, Grab.X + 4, Grab.Y - 3, 0))
+                 Raise(Editor, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, Grab.X + 4, Grab.Y - 3, 0))
+                 Assert.Equal(Start + New Size(4, -3), Editor.Location)
                  Editor.MessageLabel = "TU"
                  Editor.MessageText = "TU \SK"
                  Editor.btnSave.PerformClick()
@@ -361,7 +369,7 @@ Public Class KeyerTests
                  Fire(k, "tmrMain_Tick", Nothing, EventArgs.Empty)
                  Assert.Equal(Color.LightPink, Box.BackColor)
                  ' A click on the box raises Click on the text box it hosts.
-                 GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box.TextBox, {EventArgs.Empty})
+                 Raise(Box.TextBox, "OnClick", EventArgs.Empty)
                  Assert.True(SSDR.CurrentRadio.Connected)
                  Fire(k, "tmrMain_Tick", Nothing, EventArgs.Empty)
                  Assert.Equal(Color.LightGreen, Box.BackColor)

@@ -16,6 +16,11 @@ Friend Module User
         Return args
     End Function
 
+    ''' <summary>Raises the event on the control as a user's mouse does, through its protected On... method.</summary>
+    Friend Sub Raise(c As Control, method As String, e As EventArgs)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
+    End Sub
+
     Friend Function Field(Of T)(k As frmMorseKeyer6K, name As String) As T
         Return CType(GetType(frmMorseKeyer6K).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(k), T)
     End Function

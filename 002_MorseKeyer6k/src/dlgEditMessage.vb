@@ -29,7 +29,8 @@ Public Class dlgEditMessage
                 lblButton.MouseDown, lblMessage.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Me.Capture = True
-            m_DragStart = e.Location
+            ' The moves that follow come to the form, so the start is taken in its coordinates too.
+            m_DragStart = Me.PointToClient(sender.PointToScreen(e.Location))
             m_Dragging = True
         End If
     End Sub

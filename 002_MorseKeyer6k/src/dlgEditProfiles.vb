@@ -28,7 +28,7 @@ Public Class dlgEditProfiles
             If cboSelectProfile.Text.Length > 0 And cboSelectProfile.Text <> "<Add New Profile>" Then
                 If MsgBox("Are you certain that you want to delete the profile named """ & cboSelectProfile.Text & """?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "CONFIRM PROFILE DELETE") = MsgBoxResult.Yes Then
                     If Not DeleteProfile(cboSelectProfile.Text, errString) Then _
-                        Throw New ApplicationException("Error deleting profile named '" & txtProfileName.Text & "'")
+                        Throw New ApplicationException("Error deleting profile named '" & cboSelectProfile.Text & "' -- " & errString)
                     If Not LoadProfiles(strProfilesFile, dsProfiles, ProfileList, errString) Then Throw New ApplicationException(errString)
                     LoadProfileList()
                 End If
@@ -81,10 +81,11 @@ Public Class dlgEditProfiles
             If Not LoadProfiles(strProfilesFile, dsProfiles, ProfileList, errString) Then Throw New ApplicationException(errString)
         Catch ex As Exception
             MsgBox("Error saving profile!" & vbCrLf & vbCrLf & "ERROR:  " & ex.Message, MsgBoxStyle.Exclamation, "ERROR SAVING PROFILE!")
+            ' The profile stays in the editor, so that its changes are not lost.
+            Exit Sub
         End Try
 
-        ' Runs even if saving failed, so the editor always goes back to the empty state with a
-        ' fresh list.
+        ' Once saved, the editor goes back to the empty state with a fresh list.
         LoadProfileList()
         cboSelectProfile.SelectedIndex = -1
         CurrentEditProfile.Initialize()

@@ -1056,7 +1056,7 @@ Public Class frmMorseKeyer6K
         tsbtnAbout.Alignment = ToolStripItemAlignment.Right
 
         Dim tsSep7 As New ToolStripSeparator
-        tsMain.Items.AddRange(New ToolStripItem() {tstxtRadio, tsSep3, tscomboProfile,
+        tsMain.Items.AddRange(New ToolStripItem() {tstxtRadio, tsSep1, tscomboProfile,
                                                    tsSep3, tsbtnCW, tsSep4, tslblCWspeed,
                                                    tsudCWspeed, tsSep5, tsbtnImmediate,
                                                    tsbtnAbout, tsbtnHelp, tsSep6,
