@@ -2,14 +2,14 @@ Public Class dlgEditProfiles
     Private CurrentEditProfile As strucProfile
     Private CurrentMessage As strucMessage
 
-    Private Sub frmEditProfiles_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub dlgEditProfiles_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim xmlErrorString As String = ""
 
         EditProfilesWindowPosition = Me.Location
 
         If SaveXMLdata(SetupFileName, dsSetup, xmlErrorString) = False Then MsgBox("Error saving setup data!" & vbCrLf & vbCrLf & "ERROR:  " & xmlErrorString, MsgBoxStyle.Exclamation, "ERROR SAVING SETUP DATA!")
     End Sub
-    Private Sub frmEditProfiles_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub dlgEditProfiles_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         Me.Location = EditProfilesWindowPosition
         Me.WindowState = FormWindowState.Normal
@@ -211,10 +211,7 @@ Public Class dlgEditProfiles
         ' so a stored speed above 99 throws here.
         chkDefaultSpeed.Checked = (CurrentEditProfile.Speed >= 5)
         udSpeed.Enabled = (CurrentEditProfile.Speed >= 5)
-        If CurrentEditProfile.Speed < 5 Then
-        Else
-            udSpeed.Value = CurrentEditProfile.Speed
-        End If
+        If CurrentEditProfile.Speed >= 5 Then udSpeed.Value = CurrentEditProfile.Speed
 
         DisplayCurrentMessage()
     End Sub

@@ -59,7 +59,7 @@ Partial Class frmMorseKeyer6K
         Me.lblF6 = New System.Windows.Forms.Label()
         Me.lblF7 = New System.Windows.Forms.Label()
         Me.lblF8 = New System.Windows.Forms.Label()
-        Me.lblFl9 = New System.Windows.Forms.Label()
+        Me.lblF9 = New System.Windows.Forms.Label()
         Me.lblF11 = New System.Windows.Forms.Label()
         Me.lblF10 = New System.Windows.Forms.Label()
         Me.lblF12 = New System.Windows.Forms.Label()
@@ -412,14 +412,14 @@ Partial Class frmMorseKeyer6K
         Me.lblF8.Text = "F8"
         Me.lblF8.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
-        'lblFl9
+        'lblF9
         '
-        Me.lblFl9.Location = New System.Drawing.Point(587, 82)
-        Me.lblFl9.Name = "lblFl9"
-        Me.lblFl9.Size = New System.Drawing.Size(72, 16)
-        Me.lblFl9.TabIndex = 58
-        Me.lblFl9.Text = "F9"
-        Me.lblFl9.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.lblF9.Location = New System.Drawing.Point(587, 82)
+        Me.lblF9.Name = "lblF9"
+        Me.lblF9.Size = New System.Drawing.Size(72, 16)
+        Me.lblF9.TabIndex = 58
+        Me.lblF9.Text = "F9"
+        Me.lblF9.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'lblF11
         '
@@ -458,7 +458,7 @@ Partial Class frmMorseKeyer6K
         Me.pnlMain.Controls.Add(Me.btnMessage10)
         Me.pnlMain.Controls.Add(Me.lblF11)
         Me.pnlMain.Controls.Add(Me.btnMessage09)
-        Me.pnlMain.Controls.Add(Me.lblFl9)
+        Me.pnlMain.Controls.Add(Me.lblF9)
         Me.pnlMain.Controls.Add(Me.btnMessage08)
         Me.pnlMain.Controls.Add(Me.lblF8)
         Me.pnlMain.Controls.Add(Me.btnMessage07)
@@ -543,7 +543,7 @@ Partial Class frmMorseKeyer6K
 	Friend WithEvents lblF6 As System.Windows.Forms.Label
 	Friend WithEvents lblF7 As System.Windows.Forms.Label
 	Friend WithEvents lblF8 As System.Windows.Forms.Label
-	Friend WithEvents lblFl9 As System.Windows.Forms.Label
+	Friend WithEvents lblF9 As System.Windows.Forms.Label
 	Friend WithEvents lblF11 As System.Windows.Forms.Label
 	Friend WithEvents lblF10 As System.Windows.Forms.Label
 	Friend WithEvents lblF12 As System.Windows.Forms.Label

@@ -21,13 +21,13 @@ Public Class frmMorseKeyer6K
 	Dim OKtoSend As Boolean = False
 
     ''' <summary>
-    ''' -1 means no stored message is being sent.
+    ''' NO_MESSAGE means no stored message is being sent.
     ''' </summary>
-    Dim CurrentMessage As Short = -1
+    Dim CurrentMessage As Short = NO_MESSAGE
     ''' <summary>
-    ''' -1 means no message is armed to repeat.
+    ''' NO_MESSAGE means no message is armed to repeat.
     ''' </summary>
-    Dim RepeatMessage As Short = -1
+    Dim RepeatMessage As Short = NO_MESSAGE
     Dim NextRepeatTime As Date = Now
 
 #End Region
@@ -60,13 +60,13 @@ Public Class frmMorseKeyer6K
     End Sub
 
     Private Sub frmMorseKeyer_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        Dim MsgNr As Integer = -1
+        Dim MsgNr As Integer = NO_MESSAGE
 
         ' KeyPreview is on, so this runs before the text box's KeyDown. Marking the key handled
         ' keeps Escape and the function keys from being processed twice.
         If e.KeyCode = Keys.Escape Then
             Call StopSending()
-            RepeatMessage = -1
+            RepeatMessage = NO_MESSAGE
             e.Handled = True
             Exit Sub
         End If
@@ -77,7 +77,7 @@ Public Class frmMorseKeyer6K
             If e.Control Then
                 Call QuickEditMessage(MsgNr)
             Else
-                If CurrentMessage = -1 Then
+                If CurrentMessage = NO_MESSAGE Then
                     If e.Alt Then
                         RepeatMessage = MsgNr
                     Else
@@ -85,7 +85,7 @@ Public Class frmMorseKeyer6K
                     End If
                 ElseIf MsgNr = CurrentMessage Then
                     Call StopSending()
-                    RepeatMessage = -1
+                    RepeatMessage = NO_MESSAGE
                 End If
             End If
             e.Handled = True
@@ -181,7 +181,7 @@ Public Class frmMorseKeyer6K
                 End If
             End If
 
-            CurrentMessage = -1
+            CurrentMessage = NO_MESSAGE
 
             '   Close splash screen
             fSplash.Close()
@@ -196,7 +196,7 @@ Public Class frmMorseKeyer6K
 
             '   Set window appearance
             Me.TopMost = AlwaysOnTop
-            RepeatMessage = -1
+            RepeatMessage = NO_MESSAGE
 
             If ProfilesOkay() Then
                 '   Get currently active profile
@@ -307,14 +307,14 @@ Public Class frmMorseKeyer6K
 
         Dim MsgNr As Short
         If IsFunctionKey(e, MsgNr, False, False, False) Then
-            If CurrentMessage = -1 Then
+            If CurrentMessage = NO_MESSAGE Then
                 If e.Alt Then
                     RepeatMessage = MsgNr
                 Else
                     Call SendMessage(MsgNr)
                 End If
             ElseIf MsgNr = CurrentMessage Then
-                RepeatMessage = -1
+                RepeatMessage = NO_MESSAGE
                 Call StopSending()
             End If
             e.SuppressKeyPress = True
@@ -338,7 +338,7 @@ Public Class frmMorseKeyer6K
 
             ' Typing while a repeat is armed cancels the repeat and the pending text instead of
             ' adding the key.
-            If RepeatMessage <> -1 Then
+            If RepeatMessage <> NO_MESSAGE Then
                 Call StopSending()
             Else
                 '   Insert character into text buffer
@@ -419,15 +419,15 @@ Public Class frmMorseKeyer6K
 
         ' A repeating message is appended only after RepeatDelay seconds have passed since the
         ' previous send finished.
-        If RepeatOn AndAlso RepeatMessage <> -1 AndAlso Now > NextRepeatTime Then Call SendMessage(RepeatMessage)
+        If RepeatOn AndAlso RepeatMessage <> NO_MESSAGE AndAlso Now > NextRepeatTime Then Call SendMessage(RepeatMessage)
 
         '  SEND CONTENTS OF TEXT BUFFER
         If OKtoSend AndAlso rtbBuffer.Text.Length > 0 Then
             Call SendBuffer()
-            CurrentMessage = -1
+            CurrentMessage = NO_MESSAGE
             ' The next repeat is timed from the end of this send, not its start. With RepeatDelay
             ' = 10, the message restarts 10 seconds after its last character.
-            If RepeatOn AndAlso RepeatMessage <> -1 Then NextRepeatTime = DateAdd(DateInterval.Second, RepeatDelay, Now)
+            If RepeatOn AndAlso RepeatMessage <> NO_MESSAGE Then NextRepeatTime = DateAdd(DateInterval.Second, RepeatDelay, Now)
         End If
 
         ' OKtoSend is one-shot for Enter and serial input. With SendImmediately on it stays true,
@@ -454,7 +454,7 @@ Public Class frmMorseKeyer6K
         e.Handled = True
     End Sub
 
-    Private Sub tscomboFile_Paint(sender As Object, e As EventArgs)
+    Private Sub tscomboProfile_Paint(sender As Object, e As EventArgs)
         If tscomboProfile.SelectedIndex = -1 Then
             tscomboProfile.Text = "-- Select Profile --"
             tscomboProfile.BackColor = Color.Pink
@@ -652,7 +652,6 @@ Public Class frmMorseKeyer6K
             Dim MsgNr As Short
             Dim strLabel As String
             Dim strToolTip As String
-            Dim c As Integer = CWspeed
 
             Text = TitleText() & " -- " & CurrentProfile.Name
 
@@ -660,7 +659,7 @@ Public Class frmMorseKeyer6K
             tscomboProfile.Text = Profile.Name
 
             '	FILL IN MESSAGE BUTTONS
-            For MsgNr = 0 To 11
+            For MsgNr = 0 To NR_BUTTONS - 1
                 ' A missing or empty label marks the message as unused.
                 If IsNothing(Profile.Messages(MsgNr).ButtonLabel) Then
                     strLabel = ""
@@ -926,7 +925,7 @@ Public Class frmMorseKeyer6K
             '   GET NEXT MESSAGE FROM CURRENT PROFILE
             CurrentMessage = MsgNr
             ' CurrentMessage is set before the text is queued, so the button is highlighted and
-            ' can stop it. It returns to -1 once the tick has sent the buffer.
+            ' can stop it. It returns to NO_MESSAGE once the tick has sent the buffer.
             strMsg = CurrentProfile.Messages(MsgNr).Message
 
             '   SEND STRING TO CW TEXT BUFFER
@@ -977,7 +976,7 @@ Public Class frmMorseKeyer6K
         If Not IsNothing(modMorseKeyer6K.ProfileList) Then tscomboProfile.Items.AddRange(modMorseKeyer6K.ProfileList)
         AddHandler tscomboProfile.SelectedIndexChanged, AddressOf Me.tscomboProfile_SelectedIndexChanged
         AddHandler tscomboProfile.KeyPress, AddressOf Me.tscomboProfile_KeyPress
-        AddHandler tscomboProfile.Paint, AddressOf Me.tscomboFile_Paint
+        AddHandler tscomboProfile.Paint, AddressOf Me.tscomboProfile_Paint
 
         tsbtnCW = New ToolStripButton()
         tsbtnCW.Name = "tsbtnCW"
@@ -1020,9 +1019,6 @@ Public Class frmMorseKeyer6K
         Dim tsSep5 As New ToolStripSeparator
         Dim tsSep6 As New ToolStripSeparator
 
-        Dim tsbtTemp As New ToolStripButton()
-        tsbtTemp.Text = "-------------------"
-
         tsbtnEditProfiles = New ToolStripButton()
         tsbtnEditProfiles.Name = "tsbtnEditProfiles"
         tsbtnEditProfiles.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText
@@ -1055,7 +1051,6 @@ Public Class frmMorseKeyer6K
         tsbtnAbout.ToolTipText = "Display program information."
         tsbtnAbout.Alignment = ToolStripItemAlignment.Right
 
-        Dim tsSep7 As New ToolStripSeparator
         tsMain.Items.AddRange(New ToolStripItem() {tstxtRadio, tsSep1, tscomboProfile,
                                                    tsSep3, tsbtnCW, tsSep4, tslblCWspeed,
                                                    tsudCWspeed, tsSep5, tsbtnImmediate,
@@ -1074,8 +1069,8 @@ Public Class frmMorseKeyer6K
             ' also ends a SendBuffer loop running through DoEvents.
             SSDR.CurrentCWX.ClearBuffer()
 
-            CurrentMessage = -1
-            RepeatMessage = -1
+            CurrentMessage = NO_MESSAGE
+            RepeatMessage = NO_MESSAGE
 
         Catch ex As System.Exception
             MsgBox(ex.TargetSite.ToString & ":  " & ex.Message, MsgBoxStyle.Critical, "UNEXPECTED ERROR!")
