@@ -925,7 +925,7 @@ Public Class SSDRlib
     Public Function AddMemory(ByRef mem As Memory, Optional ByRef ErrMsg As String = "") As Boolean
 
         Try
-            Dim ModMEMOBj As New Memory(CurrentRadio, 0)
+            Dim NewMemory As New Memory(CurrentRadio, 0)
             Dim tt As Date
 
             ' Polls for up to 5 s until the new memory's Index is no longer -1. It then returns
@@ -933,17 +933,17 @@ Public Class SSDRlib
             tt = DateAdd(DateInterval.Second, 5, Now)
 
             'wait for the memory object to be creted 
-            While (ModMEMOBj.Index = -1) And (Now < tt)
+            While (NewMemory.Index = -1) And (Now < tt)
 
                 Application.DoEvents()
 
 
             End While
 
-            If (ModMEMOBj.Index = -1) Then Throw New ApplicationException("TIMEOUT ERROR:  AddMemory function timed out!")
+            If (NewMemory.Index = -1) Then Throw New ApplicationException("TIMEOUT ERROR:  AddMemory function timed out!")
 
             'then assign memory object 
-            mem = CurrentRadio.FindMemoryByIndex(ModMEMOBj.Index)
+            mem = CurrentRadio.FindMemoryByIndex(NewMemory.Index)
 
 
             Return True
@@ -1541,7 +1541,7 @@ Public Class SSDRlib
     Public Function SetMemoryProperties(_index As Int32, _mem As Memory, Optional ByRef ErrMsg As String = "") As Boolean
         Try
 
-            Dim ModMEMOBj As New Memory(CurrentRadio, 0)
+            Dim NewMemory As New Memory(CurrentRadio, 0)
 
             'then assign memory object 
             Dim mem = CurrentRadio.FindMemoryByIndex(_index)
@@ -1664,7 +1664,7 @@ Public Class SSDRlib
 
     Private Sub FormatConnectPanel(ProgramLogo As Image, ProgramName As String, ProgramVersion As String)
         Dim ImgHeight As Integer
-        Dim iMgWidth As Integer
+        Dim ImgWidth As Integer
         Dim x As Integer
         Dim y As Integer
 
@@ -1673,12 +1673,12 @@ Public Class SSDRlib
         '----------------------------------------------------------------
 
         ImgHeight = ProgramLogo.Height
-        iMgWidth = ProgramLogo.Width
+        ImgWidth = ProgramLogo.Width
 
         y = 100
         ' Scales the logo to 100 px high while keeping its aspect, so a 300x150 logo becomes
         ' 200x100. A zero-height image makes the ratio infinite and CInt throws.
-        x = CInt(iMgWidth * (y / ImgHeight))
+        x = CInt(ImgWidth * (y / ImgHeight))
 
         picLogo.Size = New Size(x, y)
         picLogo.Location = New Point(16, 16)
@@ -1759,9 +1759,9 @@ Public Class SSDRlib
 
         ' Keeps digits and dots only, so "v2.7.6" becomes "2.7.6".
         For i As Integer = 1 To _version.Length
-            Dim carObj As String = Mid(_version, i, 1)
-            'make sure carObj we are processing is numeric or has decimal (character .)
-            If IsNumeric(carObj) Or carObj = "." Then VerStr = VerStr + carObj
+            Dim Character As String = Mid(_version, i, 1)
+            'make sure Character we are processing is numeric or has decimal (character .)
+            If IsNumeric(Character) Or Character = "." Then VerStr = VerStr + Character
         Next
 
         'parse version string to get individual numbers on smartSDR API
