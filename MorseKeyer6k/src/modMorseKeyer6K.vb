@@ -266,10 +266,10 @@ Module modMorseKeyer6K
 
         'Appends a byte array to an existing byte array
         Dim ArrLen As Integer = byteInput.Length      ' Get existing length
-        Dim StrLen As Integer = byteNew.Length        ' Get length of new section
-        ReDim Preserve byteInput(ArrLen + StrLen - 1) ' Increase length of byte array
+        Dim NewLen As Integer = byteNew.Length        ' Get length of new section
+        ReDim Preserve byteInput(ArrLen + NewLen - 1) ' Increase length of byte array
 
-        For ii As Integer = 0 To StrLen - 1
+        For ii As Integer = 0 To NewLen - 1
             byteInput(ArrLen + ii) = byteNew(ii)
         Next 'ii
 

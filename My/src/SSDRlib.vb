@@ -905,15 +905,15 @@ Public Class SSDRlib
     Public ReadOnly Property ActiveSliceName() As Char
         Get
 
-            Dim Index As Char = "?"c
+            Dim SliceName As Char = "?"c
 
 
             If Not IsNothing(CurrentRadio) AndAlso CurrentRadio.Connected AndAlso (Not IsNothing(CurrentRadio.ActiveSlice)) Then
-                Index = Chr(CurrentRadio.ActiveSlice.Index + 65)
+                SliceName = Chr(CurrentRadio.ActiveSlice.Index + 65)
             End If
 
             'either fail with "?" or return the name of the ACTIVE SLICE
-            Return Index
+            Return SliceName
 
         End Get
     End Property
@@ -1067,15 +1067,15 @@ Public Class SSDRlib
 
             ' Indexes are collected first so that removals do not change the collection being
             ' walked.
-            Dim NrMemories As New ArrayList
+            Dim MemoryIndexes As New ArrayList
 
             For Each mem As Memory In CurrentRadio.MemoryList
 
-                NrMemories.Add(mem.Index)
+                MemoryIndexes.Add(mem.Index)
 
             Next
 
-            For Each Index In NrMemories
+            For Each Index In MemoryIndexes
 
                 CurrentRadio.FindMemoryByIndex(Index).Remove()
 
